@@ -69,6 +69,20 @@ Module common
         End Try
     End Sub
 
+    Public Sub SaveSettings()
+        'Write the colours as attributes of one element, with nothing before it, as LoadSettings
+        'reads only the first node
+        Dim strFullPathSettingsFile As String = Application.StartupPath & "\" & strSettingsFile
+        Dim xmlSetFile As New System.Xml.XmlTextWriter(strFullPathSettingsFile, Nothing)
+        xmlSetFile.WriteStartElement("Settings")
+        xmlSetFile.WriteAttributeString("BackColour", g_BackColour.ToArgb())
+        xmlSetFile.WriteAttributeString("ForeColour", g_ForeColour.ToArgb())
+        xmlSetFile.WriteAttributeString("FontColour", g_FontColour.ToArgb())
+        xmlSetFile.WriteEndElement()
+        xmlSetFile.Close() 'Close the file
+        g_FoundSettingFile = True
+    End Sub
+
     Public Sub ApplyTheme(ByRef frm As Form)
         'Loop through all the controls on a form and apply the colour theme(s)
         If g_FoundSettingFile = False Then

@@ -46,7 +46,7 @@ Public Class frmMain
         Dim tempTitle As String
         ' Keeps only the file name without folder or last extension, e.g. C:\Subs\movie.en.srt
         ' gives movie.en; a name with no dot is kept whole.
-        tempTitle = StrReverse(Mid(StrReverse(strSubFile), 1, (InStr(StrReverse(strSubFile), "\", CompareMethod.Text) - 1)))
+        tempTitle = StrReverse(Mid(StrReverse(strSubFile), 1, (InStr(StrReverse(strSubFile), IO.Path.DirectorySeparatorChar, CompareMethod.Text) - 1)))
         tempTitle = Mid(tempTitle, 1, (tempTitle.Length - (InStr(StrReverse(tempTitle), ".", CompareMethod.Text))))
         Me.Text = tempTitle
     End Sub
@@ -243,7 +243,7 @@ Public Class frmMain
                     ' Frame values are added as milliseconds to midnight, giving Start and End as
                     ' times of day.
                     interval = interval.AddMilliseconds(CInt(Trim(Mid(objLine, 2, InStr(objLine, "}", CompareMethod.Text) - 2))))
-                    intIdx = InStr(objLine, "}") + 3
+                    intIdx = InStr(objLine, "}") + 2
                     Dim newtemp As String = Mid(objLine, intIdx)
                     intInterval = InStr(newtemp, "}") - 1
 
