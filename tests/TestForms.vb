@@ -1,6 +1,3 @@
-Imports System.Linq
-Imports System.Reflection
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
