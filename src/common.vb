@@ -65,6 +65,7 @@ Module common
             g_FoundSettingFile = True
         Catch ex As Exception
             'Couldn't find the settings file
+            xmlSetFile.Close()
             g_FoundSettingFile = False
         End Try
     End Sub

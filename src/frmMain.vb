@@ -2,6 +2,8 @@ Public Class frmMain
 
     Private dtCurTime As Date
     Private speedFactor As Double = 1
+    Private ptDragStart As Point
+    Private Const framesPerSecond As Double = 25
     Private Enum LineType
         None = 0
         Index = 1
@@ -38,8 +40,7 @@ Public Class frmMain
         objNormalTimer.Enabled = False
 
         dtCurTime = CDate("00:00:00")
-        ' Playback begins at row position 1; row 0 is reached only by moving the slider to 0.
-        intCurIndex = 1
+        intCurIndex = 0
     End Sub
 
     Private Sub SetPlayerTitle()
@@ -67,14 +68,15 @@ Public Class frmMain
 
             Catch ex As Exception
                 MsgBox("Error Reading the Sub Titles: " & ex.Message, MsgBoxStyle.Critical)
+                Me.TopMost = True
             End Try
         End If
 
         dtIn = CDate("12:00:00 AM")
         trckMain.Minimum = 0
-        ' The slider counts row positions, e.g. Idx 1 to 120 gives a range of 0 to 119; rows
-        ' parsed before a read error are kept.
-        trckMain.Maximum = (dtblSubs.Rows(dtblSubs.Rows.Count - 1)("Idx") - dtblSubs.Rows(0)("Idx"))
+        ' The slider counts row positions, e.g. 120 rows give a range of 0 to 119, and no rows give
+        ' 0; rows parsed before a read error are kept.
+        trckMain.Maximum = Math.Max(dtblSubs.Rows.Count - 1, 0)
     End Sub
 
     Private Sub CreateDataTable()
@@ -129,8 +131,7 @@ Public Class frmMain
             Throw New InvalidOperationException("Sub File is Nothing or Blank")
         End If
 
-        Using objFile As New IO.StreamReader(strSubFile)
-            Dim objForm As New frmProgress
+        Using objFile As New IO.StreamReader(strSubFile), objForm As New frmProgress
             objForm.prgBar.MarqueeAnimationSpeed = 50
 
             ' The main form is TopMost, so it steps back while the progress form shows, and is
@@ -213,12 +214,11 @@ Public Class frmMain
         Dim dataline As DataRow
         Dim curLineType As LineType
         Dim startInterval, interval As Date
-        Dim dialog As String
+        Dim dialog As String = String.Empty
         Dim intInterval As Integer
         Dim intIdx As Integer
 
-        Using objFile As New IO.StreamReader(strSubFile)
-            Dim objForm As New frmProgress
+        Using objFile As New IO.StreamReader(strSubFile), objForm As New frmProgress
             ' Row numbering for this format starts at 2.
             Dim idx As Integer = 2
             objForm.prgBar.MarqueeAnimationSpeed = 50
@@ -233,21 +233,21 @@ Public Class frmMain
 
             objForm.BringToFront()
 
-            ' Each pass consumes two lines and parses only the second.
+            ' Each pass reads and parses one line.
             While Not (objFile.EndOfStream)
                 curLineType = LineType.None
 
                 strLine = objFile.ReadLine()
-                Dim objLine As String = objFile.ReadLine()
+                Dim objLine As String = strLine
                 If InStr(objLine, "}") <> 0 Then
-                    ' Frame values are added as milliseconds to midnight, giving Start and End as
-                    ' times of day.
-                    interval = interval.AddMilliseconds(CInt(Trim(Mid(objLine, 2, InStr(objLine, "}", CompareMethod.Text) - 2))))
+                    ' Frame numbers become milliseconds at framesPerSecond, added to midnight, giving
+                    ' Start and End as times of day.
+                    interval = interval.AddMilliseconds(CInt(Trim(Mid(objLine, 2, InStr(objLine, "}", CompareMethod.Text) - 2))) * 1000 / framesPerSecond)
                     intIdx = InStr(objLine, "}") + 2
                     Dim newtemp As String = Mid(objLine, intIdx)
                     intInterval = InStr(newtemp, "}") - 1
 
-                    startInterval = startInterval.AddMilliseconds(Trim(Mid(newtemp, 1, intInterval)))
+                    startInterval = startInterval.AddMilliseconds(Trim(Mid(newtemp, 1, intInterval)) * 1000 / framesPerSecond)
                     newtemp = Mid(newtemp, intInterval + 2)
                     dialog = newtemp
                     curLineType = LineType.TimeLine
@@ -310,9 +310,10 @@ Public Class frmMain
 
         hr = DateDiff(DateInterval.Hour, dtInterval, dtStart)
         mins = DateDiff(DateInterval.Minute, dtInterval, dtStart)
-        secs = DateDiff(DateInterval.Second, dtInterval, dtStart)
-        ' DateDiff counts second boundaries, so the millisecond parts correct it, e.g. End
-        ' 00:00:05.800 to Start 00:00:07.200 gives 2000 - 600 = 1400 ms.
+        secs = DateDiff(DateInterval.Second, dtInterval.AddMilliseconds(-dtInterval.Millisecond), dtStart)
+        ' Counted from the previous End's whole second, DateDiff counts second boundaries, so the
+        ' millisecond parts correct it, e.g. End 00:00:05.800 to Start 00:00:07.200 gives
+        ' 2000 - 600 = 1400 ms.
         millisecs = dtStart.Millisecond - dtInterval.Millisecond
         ' A Timer rejects an Interval below 1, so a gap inside one second is raised by one second.
         If secs = 0 Then secs = 1
@@ -443,13 +444,18 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' The form has no border, so a left-drag on its surface moves the window.
+    ''' The form has no border, so a left-drag on its surface moves the window by the cursor's
+    ''' move from where the button went down.
     ''' </summary>
     Private Sub frmMain_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            Me.Top += e.Y
-            Me.Left += e.X
+            Me.Top += e.Y - ptDragStart.Y
+            Me.Left += e.X - ptDragStart.X
         End If
+    End Sub
+
+    Private Sub frmMain_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
+        ptDragStart = e.Location
     End Sub
 
     Private Sub objNormalTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objNormalTimer.Tick

@@ -1,8 +1,9 @@
 Public Class PlayerTests
 
+    ' The numbering skips 3, and the last gap, 1.8 s to 3.2 s, ends on a lower millisecond part.
     Private ReadOnly Srt As String() = {"1", "00:00:00,000 --> 00:00:01,000", "Zero", "",
-                                        "2", "00:00:01,000 --> 00:00:02,000", "One", "second line", "",
-                                        "3", "00:00:02,000 --> 00:00:03,500", "Two"}
+                                        "2", "00:00:01,000 --> 00:00:01,800", "One", "second line", "",
+                                        "4", "00:00:03,200 --> 00:00:04,500", "Two"}
 
     Private Function Ms(ByVal row As Integer, ByVal column As String) As Double
         Return CDate(dtblSubs.Rows(row)(column)).TimeOfDay.TotalMilliseconds
@@ -17,9 +18,9 @@ Public Class PlayerTests
             Assert.Equal(3, dtblSubs.Rows.Count)
             Assert.Equal(2, dtblSubs.Rows(1)("Idx"))
             Assert.Equal(1000.0, Ms(1, "Start"))
-            Assert.Equal(2000.0, Ms(1, "End"))
+            Assert.Equal(1800.0, Ms(1, "End"))
             Assert.Equal("One" & vbCrLf & "second line", dtblSubs.Rows(1)("Dialog"))
-            Assert.Equal(3500.0, Ms(2, "End"))
+            Assert.Equal(4500.0, Ms(2, "End"))
             Assert.Equal(2, frm.trckMain.Maximum)
             Assert.True(frm.btnPlay.Enabled And frm.btnStop.Enabled And frm.trckMain.Enabled)
         End Using
@@ -28,13 +29,15 @@ Public Class PlayerTests
     <Fact>
     Public Sub FrameStyleFileIsHandedToSubFileToTable()
         Using frm As frmMain = NewPlayer()
-            DropFile(frm, "txtTitles_DragDrop", SubFile("clip.sub", "{1}{1}25.000", "{1000}{2500}One", "", "{3000}{4500}Two"))
+            DropFile(frm, "txtTitles_DragDrop", SubFile("clip.sub", "{25}{50}One", "{75}{112}Two"))
 
             Assert.Equal(2, dtblSubs.Rows.Count)
             Assert.Equal(2, dtblSubs.Rows(0)("Idx"))
+            Assert.Equal(1000.0, Ms(0, "Start"))
+            Assert.Equal("One", dtblSubs.Rows(0)("Dialog"))
             Assert.Equal(3, dtblSubs.Rows(1)("Idx"))
             Assert.Equal(3000.0, Ms(1, "Start"))
-            Assert.Equal(4500.0, Ms(1, "End"))
+            Assert.Equal(4480.0, Ms(1, "End"))
             Assert.Equal("Two", dtblSubs.Rows(1)("Dialog"))
             Assert.Equal(1, frm.trckMain.Maximum)
         End Using
@@ -69,6 +72,11 @@ Public Class PlayerTests
             DropFile(frm, "txtTitles_DragDrop", SubFile("notes.doc", Srt))
             Assert.Equal("Sub Title Player", frm.Text)
             Assert.False(frm.btnPlay.Enabled)
+
+            DropFile(frm, "txtTitles_DragDrop", SubFile("notes.txt", "no sub titles here"))
+            Assert.Equal("notes", frm.Text)
+            Assert.Equal(0, dtblSubs.Rows.Count)
+            Assert.Equal(0, frm.trckMain.Maximum)
         End Using
     End Sub
 
@@ -79,12 +87,14 @@ Public Class PlayerTests
             Handle(frm, "btnPlay_Click", EventArgs.Empty)
             Assert.False(frm.btnPlay.Enabled)
 
+            WaitFor(Function() frm.txtTitles.Text = "Zero")
+            Assert.Equal("0", frm.lblCurIdx.Text)
+            Assert.Equal(0, frm.trckMain.Value)
             WaitFor(Function() frm.txtTitles.Text = "One" & vbCrLf & "second line")
             Assert.Equal("1", frm.lblCurIdx.Text)
-            Assert.Equal(1, frm.trckMain.Value)
             WaitFor(Function() frm.txtTitles.Text = "")
             WaitFor(Function() frm.txtTitles.Text = "Two")
-            Assert.Equal("2", frm.lblCurIdx.Text)
+            Assert.Equal("3", frm.lblCurIdx.Text)
             Assert.Equal(2, frm.trckMain.Value)
             Assert.True(frm.lblCurrentDuration.Text >= "00:00:02", frm.lblCurrentDuration.Text)
 
@@ -102,8 +112,9 @@ Public Class PlayerTests
             Handle(frm, "trckMain_Scroll", EventArgs.Empty)
 
             Assert.False(frm.btnPlay.Enabled)
-            Assert.Equal("2", frm.lblCurIdx.Text)
-            Assert.Equal("00:00:02", frm.lblCurrentDuration.Text)
+            Assert.Equal("3", frm.lblCurIdx.Text)
+            Assert.Equal("00:00:01", frm.lblCurrentDuration.Text)
+            Assert.Equal(1400, frm.objTimer.Interval)
             WaitFor(Function() frm.txtTitles.Text = "Two")
         End Using
     End Sub
@@ -138,8 +149,9 @@ Public Class PlayerTests
             Assert.False(frm.objTimer.Enabled Or frm.objClearSub.Enabled Or frm.objNormalTimer.Enabled)
 
             Dim start As Point = frm.Location
-            Handle(frm, "frmMain_MouseMove", New MouseEventArgs(MouseButtons.Left, 0, 5, 7, 0))
-            Assert.Equal(New Point(start.X + 5, start.Y + 7), frm.Location)
+            Handle(frm, "frmMain_MouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+            Handle(frm, "frmMain_MouseMove", New MouseEventArgs(MouseButtons.Left, 0, 8, 12, 0))
+            Assert.Equal(New Point(start.X + 3, start.Y + 7), frm.Location)
         End Using
     End Sub
 End Class
