@@ -31,7 +31,6 @@ Module common
 #Region "Load/Save Settings and Colours"
     Public Sub LoadSettings()
         'Read in the settings and get the applied colour
-        Dim g_strColour As New Color
         Dim strFullPathSettingsFile As String = Application.StartupPath & "\" & strSettingsFile
         Dim xmlSetFile As New System.Xml.XmlTextReader(strFullPathSettingsFile)
         xmlSetFile.XmlResolver = Nothing

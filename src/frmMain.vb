@@ -53,8 +53,6 @@ Public Class frmMain
     End Sub
 
     Private Sub LoadSubFile()
-        Dim dtIn As Date
-
         Try
             Call CreateDataTable()
         Catch ex As Exception
@@ -72,7 +70,6 @@ Public Class frmMain
             End Try
         End If
 
-        dtIn = CDate("12:00:00 AM")
         trckMain.Minimum = 0
         ' The slider counts row positions, e.g. 120 rows give a range of 0 to 119, and no rows give
         ' 0; rows parsed before a read error are kept.
@@ -238,13 +235,12 @@ Public Class frmMain
                 curLineType = LineType.None
 
                 strLine = objFile.ReadLine()
-                Dim objLine As String = strLine
-                If InStr(objLine, "}") <> 0 Then
+                If InStr(strLine, "}") <> 0 Then
                     ' Frame numbers become milliseconds at framesPerSecond, added to midnight, giving
                     ' Start and End as times of day.
-                    interval = interval.AddMilliseconds(CInt(Trim(Mid(objLine, 2, InStr(objLine, "}", CompareMethod.Text) - 2))) * 1000 / framesPerSecond)
-                    intIdx = InStr(objLine, "}") + 2
-                    Dim newtemp As String = Mid(objLine, intIdx)
+                    interval = interval.AddMilliseconds(CInt(Trim(Mid(strLine, 2, InStr(strLine, "}", CompareMethod.Text) - 2))) * 1000 / framesPerSecond)
+                    intIdx = InStr(strLine, "}") + 2
+                    Dim newtemp As String = Mid(strLine, intIdx)
                     intInterval = InStr(newtemp, "}") - 1
 
                     startInterval = startInterval.AddMilliseconds(Trim(Mid(newtemp, 1, intInterval)) * 1000 / framesPerSecond)
@@ -284,8 +280,8 @@ Public Class frmMain
     End Sub
 
     Private Sub StartPlayingSubtitles()
-        Dim hr, mins, secs, millisecs As Integer
-        Dim dtEnd, dtStart, dtInterval As Date
+        Dim secs, millisecs As Integer
+        Dim dtStart, dtInterval As Date
 
         ' Past the last row playback stops and Play is enabled again.
         If intCurIndex >= dtblSubs.Rows.Count Then
@@ -296,7 +292,6 @@ Public Class frmMain
         End If
 
         dtStart = CDate(dtblSubs.Rows(intCurIndex)("Start"))
-        dtEnd = CDate(dtblSubs.Rows(intCurIndex)("End"))
 
         ' The wait before a line runs from the previous row's End, or from midnight for row 0, to
         ' this row's Start.
@@ -308,8 +303,6 @@ Public Class frmMain
         ' The elapsed clock is resynced here to the previous End on every entry.
         dtCurTime = dtInterval
 
-        hr = DateDiff(DateInterval.Hour, dtInterval, dtStart)
-        mins = DateDiff(DateInterval.Minute, dtInterval, dtStart)
         secs = DateDiff(DateInterval.Second, dtInterval.AddMilliseconds(-dtInterval.Millisecond), dtStart)
         ' Counted from the previous End's whole second, DateDiff counts second boundaries, so the
         ' millisecond parts correct it, e.g. End 00:00:05.800 to Start 00:00:07.200 gives
@@ -358,7 +351,7 @@ Public Class frmMain
     End Function
 
     Private Sub objTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles objTimer.Tick
-        Dim hr, mins, secs As Double
+        Dim secs As Double
         Dim dtStart, dtEnd As Date
 
         ' Each entry runs objTimer once for the gap and then objClearSub once for the display, and
@@ -369,8 +362,6 @@ Public Class frmMain
 
         dtStart = CDate(dtblSubs.Rows(intCurIndex)("Start"))
         dtEnd = CDate(dtblSubs.Rows(intCurIndex)("End"))
-        hr = DateDiff(DateInterval.Hour, dtStart, dtEnd)
-        mins = DateDiff(DateInterval.Minute, dtStart, dtEnd)
         ' Display time is whole seconds, at least 1, scaled by speedFactor, e.g. 2 s at 0.7 gives
         ' 1400 ms.
         secs = DateDiff(DateInterval.Second, dtStart, dtEnd)
@@ -429,7 +420,7 @@ Public Class frmMain
     End Sub
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Call ApplyTheme(CType(Me, Form))
+        Call ApplyTheme(Me)
     End Sub
 
     Private Sub frmMain_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseClick
@@ -479,7 +470,7 @@ Public Class frmMain
         frmOpt = New frmOptions
         frmOpt.ShowDialog(Me)
         ' Reapplied after the dialog closes so option changes take effect.
-        Call ApplyTheme(CType(Me, Form))
+        Call ApplyTheme(Me)
     End Sub
 
     Private Sub txtTitles_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles txtTitles.DragDrop
