@@ -122,7 +122,7 @@ Public Class frmMain
         Dim curLineType As LineType
         Dim Idx As Integer
         Dim EndDT, StartDT As Date
-        Dim temp As String
+        Dim dialog As String
 
         If strSubFile Is String.Empty Or strSubFile Is Nothing Then
             Throw New InvalidOperationException("Sub File is Nothing or Blank")
@@ -181,7 +181,7 @@ Public Class frmMain
                     strLine = objFile.ReadLine()
                     ' Each dialog line gets a line break; the last one is removed by Trim when the
                     ' row is stored.
-                    temp = temp & strLine & vbCrLf
+                    dialog = dialog & strLine & vbCrLf
                 Loop
 
                 ' Parsing runs on the UI thread, so this keeps the progress marquee moving.
@@ -190,13 +190,13 @@ Public Class frmMain
                 dataline(0) = Idx    '"Idx"
                 dataline(1) = StartDT    '"Start"
                 dataline(2) = EndDT  '"End"
-                dataline(3) = temp.Trim()    '"Dialog"
+                dataline(3) = dialog.Trim()    '"Dialog"
                 dtblSubs.Rows.Add(dataline)
                 ' Cleared so the next entry does not inherit values from this one.
                 Idx = 0
                 StartDT = Nothing
                 EndDT = Nothing
-                temp = String.Empty
+                dialog = String.Empty
                 dtblSubs.AcceptChanges()
             End While
             objForm.Dispose()
@@ -210,9 +210,9 @@ Public Class frmMain
         Dim strLine As String
         Dim dataline As DataRow
         Dim curLineType As LineType
-        Dim startInterval, interval As Date
+        Dim EndDT, StartDT As Date
         Dim dialog As String = String.Empty
-        Dim intInterval As Integer
+        Dim intEndLength As Integer
         Dim intIdx As Integer
 
         Using objFile As New IO.StreamReader(strSubFile), objForm As New frmProgress
@@ -238,13 +238,13 @@ Public Class frmMain
                 If InStr(strLine, "}") <> 0 Then
                     ' Frame numbers become milliseconds at framesPerSecond, added to midnight, giving
                     ' Start and End as times of day.
-                    interval = interval.AddMilliseconds(CInt(Trim(Mid(strLine, 2, InStr(strLine, "}", CompareMethod.Text) - 2))) * 1000 / framesPerSecond)
+                    StartDT = StartDT.AddMilliseconds(CInt(Trim(Mid(strLine, 2, InStr(strLine, "}", CompareMethod.Text) - 2))) * 1000 / framesPerSecond)
                     intIdx = InStr(strLine, "}") + 2
                     Dim newtemp As String = Mid(strLine, intIdx)
-                    intInterval = InStr(newtemp, "}") - 1
+                    intEndLength = InStr(newtemp, "}") - 1
 
-                    startInterval = startInterval.AddMilliseconds(Trim(Mid(newtemp, 1, intInterval)) * 1000 / framesPerSecond)
-                    newtemp = Mid(newtemp, intInterval + 2)
+                    EndDT = EndDT.AddMilliseconds(Trim(Mid(newtemp, 1, intEndLength)) * 1000 / framesPerSecond)
+                    newtemp = Mid(newtemp, intEndLength + 2)
                     dialog = newtemp
                     curLineType = LineType.TimeLine
                 End If
@@ -252,13 +252,13 @@ Public Class frmMain
                 Application.DoEvents()
                 dataline = dtblSubs.NewRow()
                 dataline(0) = idx  '"Idx"
-                dataline(1) = interval    '"Start"
-                dataline(2) = startInterval  '"End"
+                dataline(1) = StartDT    '"Start"
+                dataline(2) = EndDT  '"End"
                 dataline(3) = dialog.Trim()   '"Dialog"
                 dtblSubs.Rows.Add(dataline)
                 idx += 1
-                interval = Nothing
-                startInterval = Nothing
+                StartDT = Nothing
+                EndDT = Nothing
                 dialog = String.Empty
                 dtblSubs.AcceptChanges()
             End While
