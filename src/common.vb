@@ -1,6 +1,6 @@
 Module common
 
-#Region "1. - Globals Variables and public values"
+#Region "Globals Variables and public values"
     Public strSubFile As String  'Holds the path and file name of the current Sub Title file
     Public frmMn As New frmMain
     Public ReadOnly strSettingsFile As String = "settings.xml"
