@@ -304,9 +304,8 @@ Public Class frmMain
         dtCurTime = dtInterval
 
         secs = DateDiff(DateInterval.Second, dtInterval.AddMilliseconds(-dtInterval.Millisecond), dtStart)
-        ' Counted from the previous End's whole second, DateDiff counts second boundaries, so the
-        ' millisecond parts correct it, e.g. End 00:00:05.800 to Start 00:00:07.200 gives
-        ' 2000 - 600 = 1400 ms.
+        ' Whole seconds are counted from the previous End's whole second, and the millisecond parts
+        ' correct them, e.g. End 00:00:05.800 to Start 00:00:07.200 gives 2000 - 600 = 1400 ms.
         millisecs = dtStart.Millisecond - dtInterval.Millisecond
         ' A Timer rejects an Interval below 1, so a gap inside one second is raised by one second.
         If secs = 0 Then secs = 1
